@@ -211,7 +211,7 @@ Public Class AddinModule
                 b = a
             End If
         Next
-        If Not (ExcelApp.ActiveWorkbook.Worksheets("Jogo").Select) Then                                 ' se não tem uma planilha Jogo
+        If b = 0 OrElse Not (ExcelApp.ActiveWorkbook.Worksheets("Jogo").Select) Then                    ' se não tem uma planilha Jogo
             MsgBox("Planilha de jogo não encontrada.")
         Else
             JogoEstrategico = ExcelApp.ActiveWorkbook.Worksheets("Jogo")                                '' STEP 2: ''
@@ -337,7 +337,7 @@ Public Class AddinModule
 
 
                                         For i = 1 To Qjog - 1
-                                            If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) Then
+                                            If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) And (MatrizInfoPayoff(e, Qjog - 1) = payoff(Qjog - 1)) Then
                                                 j = j + 1
                                             End If
                                         Next

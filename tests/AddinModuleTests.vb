@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Runtime.InteropServices
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Each test drives a new Excel with a connected AddinModule through the host's own input:
 ''' typing into the ribbon, clicking its buttons and entering cells.

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>Registration as regasm does it, and Excel's start-up that loads what is registered.</summary>

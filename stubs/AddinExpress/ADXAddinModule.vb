@@ -1,8 +1,5 @@
 ' Stand-in for Add-in Express's add-in module base (AddinExpress.MSO.ADXAddinModule): the module
 ' that Office creates by its ProgId and connects, and the registry entries that make Office load it.
-Imports System.ComponentModel
-Imports System.Runtime.InteropServices
-Imports Microsoft.Win32
 
 Namespace AddinExpress.MSO
 

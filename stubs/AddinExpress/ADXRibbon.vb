@@ -1,7 +1,5 @@
 ' Stand-in for Add-in Express's ribbon controls (AddinExpress.MSO.ADXRibbon*): each control keeps
 ' what the add-in sets on it, and the host reads them to show the ribbon and hand on typing and clicks.
-Imports System.ComponentModel
-Imports System.Drawing
 
 Namespace AddinExpress.MSO
 

@@ -1,7 +1,6 @@
 ' Stand-in for Excel's object model (Microsoft.Office.Interop.Excel), as NEFinder calls it: an
 ' application with one workbook, its sheets, and cells that hold values, a font colour and the
 ' Locked flag that a protected sheet enforces.
-Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Excel
 

@@ -1,13 +1,6 @@
 ' Stand-in for Excel as a program, with regasm's part before it: registers (or with /u unregisters)
 ' the given add-in assemblies, starts with one workbook, loads every add-in registered with
 ' LoadBehavior 3, shows its ribbon, and hands on what the user types to the ribbon and the cells.
-Imports System.ComponentModel
-Imports System.Reflection
-Imports System.Runtime.InteropServices
-Imports System.Text.RegularExpressions
-Imports AddinExpress.MSO
-Imports Microsoft.Office.Interop.Excel
-Imports Microsoft.Win32
 
 Public Module Program
 

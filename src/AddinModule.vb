@@ -67,32 +67,33 @@ Public Class AddinModule
         Dim JogoEstrategico As Excel.Worksheet                                  ' Define classe de planilha Jogo
         Dim Matriz As Object(,)                                                 ' Matriz auxiliar para gerar lista de jogos
 
-        ' Exit For matters here: the upper bound Sheets.Count is evaluated only once, so going
-        ' on after a deletion would index one past the end.
-        For a = 1 To Sheets.Count
-            If Sheets(a).Name = "Jogo" Then
-                Sheets(a).Delete()
-                Exit For
-            End If
-        Next
-
         ' CType from text throws InvalidCastException on an empty or non-numeric box.
         ' MaxLength 2 on both boxes caps the values at 99.
         Qjog = CType(Jogadores.Text, Integer)                                   ' conversão de Jogadores da Combobox para Int
         Qalt1 = CType(Alternativas.Text, Integer)                               ' Alternativas para Int
 
-        JogoEstrategico = ExcelApp.ActiveWorkbook.Worksheets.Add()              ' Adiciona a plamilha de jogo, JogoEstrategico
-        JogoEstrategico.Name = "Jogo"                                           ' Nomeia a planilha como Jogo
         ' Qalt1 ^ Qjog is a Double rounded to Long, so 3 alternatives and 4 players give 81
-        ' rows. When the Double exceeds the Long range, the conversion throws
-        ' OverflowException before the row check below.
-        Qalt = CType(Qalt1 ^ Qjog, Long)                                        ' Qalt <- numero de alternativas^numero de jogadores
+        ' rows. Min caps it one above the row limit, so a Double beyond the Long range
+        ' reaches the row check below instead of throwing OverflowException.
+        Qalt = CType(Min(Qalt1 ^ Qjog, 1048577), Long)                          ' Qalt <- numero de alternativas^numero de jogadores
 
 
         ' 1048576 is the number of rows on an Excel worksheet.
         If (Qalt > 1048576) Then                                                ' Se Qalt > que numero max de linhas do excel, entao vai dar a msgbox 
             MsgBox("Devido ao número máximo de linhas do Excel, o NEFinder não pode criar o jogo. Diminua o número de jogadores ou alternativas.")
         Else
+            ' Exit For matters here: the upper bound Sheets.Count is evaluated only once, so going
+            ' on after a deletion would index one past the end.
+            For a = 1 To Sheets.Count
+                If Sheets(a).Name = "Jogo" Then
+                    Sheets(a).Delete()
+                    Exit For
+                End If
+            Next
+
+            JogoEstrategico = ExcelApp.ActiveWorkbook.Worksheets.Add()          ' Adiciona a plamilha de jogo, JogoEstrategico
+            JogoEstrategico.Name = "Jogo"                                       ' Nomeia a planilha como Jogo
+
             ReDim Matriz(Qalt - 1, Qjog - 1)                                    ' Deixa a matriz com os tamanhos desejados
             Dim aux As Integer = 0                                              ' Coloca aux <- 0
             Dim contador As Long = 0                                            ' Contador ta zerado
@@ -182,10 +183,10 @@ Public Class AddinModule
 
             ExcelApp.ActiveWorkbook.Worksheets("Jogo").Select()              ' seleciona a planilha jogo
 
-            ExcelApp.DisplayAlerts = True                                    ' turns on display alerts
-            ExcelApp.StatusBar = False                                       ' turns off status bar info
-            ExcelApp.ScreenUpdating = True                                   ' Turns on Screen Updating
         End If
+        ExcelApp.DisplayAlerts = True                                        ' turns on display alerts
+        ExcelApp.StatusBar = False                                           ' turns off status bar info
+        ExcelApp.ScreenUpdating = True                                       ' Turns on Screen Updating
     End Sub
 
     Private Sub SolucionarJogo_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles SolucionarJogo.OnClick
@@ -277,10 +278,12 @@ Public Class AddinModule
                 ReDim payoff(Qjog)
                 ReDim perfiljog(Qjog)
                 ReDim AchouAlternativa(Qjog)
-                ReDim PayoffSumInv(Qjog)
+                ReDim PayoffSumInv(Qalt1)
+                ' The last player ties on at most Qalt1 - 1 alternatives, so Qalt1 + 1 slots
+                ' always leave an empty one after the last tie.
                 ' A String element starts as Nothing, and VB's = treats Nothing as equal to
                 ' "", so an unset slot already counts as empty in the "" checks below.
-                ReDim PayoffSum(Qjog)
+                ReDim PayoffSum(Qalt1)
 
                 BateJog = 1
 
@@ -428,9 +431,11 @@ Public Class AddinModule
                                             ' Resets qualquer alternativa que jah percorreu todo o jogo'
                                             If (j = Qjog - 1) Then
                                                 ' A new strict best for the last player makes any
-                                                ' saved ties stale, so the list is cleared.
+                                                ' saved ties stale, so the list is cleared and n goes
+                                                ' back to slot 0.
                                                 h = 0
-                                                For l = 0 To Qjog - 1
+                                                n = 0
+                                                For l = 0 To Qalt1
                                                     PayoffSum(l) = ""
                                                     PayoffSumInv(l) = ""
                                                 Next
@@ -533,7 +538,7 @@ Public Class AddinModule
                         If (CType(PayoffSum(h), String) = "") Then
                             UltimoPayoff = True
                             h = 0
-                            For l = 0 To Qjog - 1
+                            For l = 0 To Qalt1
                                 PayoffSum(l) = ""
                                 PayoffSumInv(l) = ""
                             Next
@@ -601,11 +606,10 @@ Public Class AddinModule
             JogoEstrategico.Range(JogoEstrategico.Cells(4, Qjog + 2), JogoEstrategico.Cells(4 + Qalt, (Qjog * 2) + 1)).Locked = False ' Unlocks these cells
             JogoEstrategico.Protect("8sdsjkfs89dsjh__9sd8**jsdf")    ' protege a planilha 
 
-            ExcelApp.DisplayAlerts = True                           ' Turns on display alerts
-            ExcelApp.StatusBar = False                              ' Turns off status bar info
-            ExcelApp.ScreenUpdating = True                          ' Screen Updating is On 
-
         End If
+        ExcelApp.DisplayAlerts = True                               ' Turns on display alerts
+        ExcelApp.StatusBar = False                                  ' Turns off status bar info
+        ExcelApp.ScreenUpdating = True                              ' Screen Updating is On 
     End Sub
 
     Private Sub SobreNEFinder_OnClick(ByVal sender As Object, ByVal control As AddinExpress.MSO.IRibbonControl, ByVal pressed As Boolean) Handles SobreNEFinder.OnClick

@@ -85,9 +85,13 @@ Public Class AddinModuleTests
 
     <Fact>
     Public Sub CriarJogoRefusesMoreProfilesThanExcelHasRows()
-        Enter("Jogadores=21", "Alternativas=2")
+        Enter("Jogadores=2", "Alternativas=2", "Criar jogo", "Jogadores=21")
         Assert.True(ShowsMessageBox(Sub() Enter("Criar jogo")))
-        Assert.Null(Jogo.Cells(5, 2).Value)
+        Assert.Equal(2.0, Jogo.Cells(8, 3).Value)
+        Assert.True(app.ScreenUpdating)
+
+        Enter("Jogadores=20", "Alternativas=20")
+        Assert.True(ShowsMessageBox(Sub() Enter("Criar jogo")))
     End Sub
 
     <Fact>
@@ -122,9 +126,12 @@ Public Class AddinModuleTests
     End Sub
 
     <Fact>
-    Public Sub SolucionarJogoIgnoresTheLastPlayersOtherTiedAlternatives()
+    Public Sub SolucionarJogoSortsOutTheLastPlayersTies()
         CreateAndSolve(2, 3, 8, 1, 7, 4, 2, 7, 8, 6, 8, 3, 8, 7, 2, 2, 7, 6, 2, 3)
         Assert.Equal({"1,2", "2,3", "3,2"}, Equilibria(2).OrderBy(Function(profile) profile))
+
+        CreateAndSolve(2, 4, 1, 1, 2, 1, 1, 1, 1, 1, 1, 1, 2, 1, 1, 2, 1, 2, 2, 2, 1, 1, 1, 3, 1, 3, 2, 2, 1, 1, 1, 4, 1, 4)
+        Assert.Equal({"1,3", "1,4", "2,1", "2,2"}, Equilibria(2).OrderBy(Function(profile) profile))
     End Sub
 
     <Fact>
@@ -137,6 +144,7 @@ Public Class AddinModuleTests
     Public Sub SolucionarJogoWithoutAGameShowsItsMessage()
         Assert.True(ShowsMessageBox(Sub() Enter("Solucionar jogo")))
         Assert.Equal(1, app.ActiveWorkbook.Worksheets.Count)
+        Assert.True(app.ScreenUpdating)
     End Sub
 
     <Fact>

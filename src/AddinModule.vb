@@ -207,7 +207,7 @@ Public Class AddinModule
 
 
         ' Descobre qual planilha e a do Jogo
-        For a = 1 To ExcelApp.ActiveWorkbook.Worksheets.Count                                           '' STEP 1: ''
+        For a = 1 To ExcelApp.ActiveWorkbook.Worksheets.Count
             If ExcelApp.ActiveWorkbook.Worksheets(a).Name = "Jogo" Then                                     ' descobre qual planilha e a especificada
                 b = a
             End If
@@ -215,7 +215,7 @@ Public Class AddinModule
         If b = 0 OrElse Not (ExcelApp.ActiveWorkbook.Worksheets("Jogo").Select) Then                    ' se não tem uma planilha Jogo
             MsgBox("Planilha de jogo não encontrada.")
         Else
-            JogoEstrategico = ExcelApp.ActiveWorkbook.Worksheets("Jogo")                                '' STEP 2: ''
+            JogoEstrategico = ExcelApp.ActiveWorkbook.Worksheets("Jogo")
             'find parameters
             Qjog = CType(JogoEstrategico.Range("A1").Value, Int32)                                          ' Passando numero de jogadores para int32
             Qalt1 = CType(JogoEstrategico.Range("A2").Value, Int32)                                         ' Passando numero de alternativas para int32
@@ -243,7 +243,7 @@ Public Class AddinModule
                 Cabecalho(a) = JogoEstrategico.Cells(4, Qjog + 2 + a).Value
             Next
 
-            k = 1                                                                                           '' STEP 3: ''
+            k = 1
             startTime = Now                                                                                 ' Start da hora para medir o tempo de processamento
             ' Every value needed is already copied into the arrays, and deleting and re-adding
             ' the sheet wipes earlier results. The delete has to come after the copy.
@@ -288,7 +288,7 @@ Public Class AddinModule
                 BateJog = 1
 
                 ' Achando Nash
-                n = 0                                                                                       '' STEP 4: ''
+                n = 0
                 ' For each player d, PayoffColunaJogador(d) holds the best payoff found for
                 ' the current profile and payoff(d) the alternative that earns it.
                 ReDim PayoffColunaJogador(Qjog - 1)
@@ -304,7 +304,7 @@ Public Class AddinModule
                     ' perfiljog(0) to perfiljog(Qjog - 2) is the profile under test for every
                     ' player but the last, starting at all 1s. The last player's alternative
                     ' is its best response instead.
-                    perfiljog(l) = 1                                                                        '' STEP 5: ''
+                    perfiljog(l) = 1
                 Next
 
                 ' m is 0 at the start of every pass: the odometer below sets it to -1 to
@@ -312,17 +312,17 @@ Public Class AddinModule
                 ' perfiljog(0) and the odometer moves the rest.
                 For m = 0 To Qjog - 2
 
-                    For f = 1 To Qalt1                                                                      '' STEP 6: ''
+                    For f = 1 To Qalt1
                         g = -1
                         For k = 1 To Qjog
 
                             ' Players are processed last column first: d = Qjog - 1 when k =
                             ' 1, down to d = 0.
-                            d = Qjog - k                                                                    '' STEP 7: ''
+                            d = Qjog - k
 
 
                             'Passo 1 checando se o payoff Sum já está salvo pela AchaNash, caso esteja felicidades'
-                            If (d = Qjog - 1) And Not (PayoffSum(h) = "") Then                              '' STEP 8: ''
+                            If (d = Qjog - 1) And Not (PayoffSum(h) = "") Then
                                 PayoffColunaJogador(d) = PayoffSumInv(h)
                                 payoff(d) = PayoffSum(h)
                                 UltimoPayoff = False
@@ -331,7 +331,7 @@ Public Class AddinModule
                             End If
 
                             ' Passo 2             calcula o numero de refeitas do loop
-                            For e = 0 To Qalt - 1                                                           '' STEP 9: ''
+                            For e = 0 To Qalt - 1
 
 
                                 'Checar alternativas repetidas para o ultimo jogador'
@@ -385,7 +385,7 @@ Public Class AddinModule
                                     ' Afterwards g = 0 and i starts at 2, which leaves out the
                                     ' last player's column; that column is matched against its
                                     ' best response instead.
-                                    For i = (2 + g) To Qjog                                                 '' STEP 10: ''
+                                    For i = (2 + g) To Qjog
                                         If (i <= Qjog) Then
                                             If (Qjog - i <> d) Then
                                                 If (MatrizInfoPayoff(e, Qjog - i) = perfiljog(Qjog - i)) Then
@@ -403,7 +403,7 @@ Public Class AddinModule
                                         End If
                                     Next
 
-                                    ' Passo 3                                '' STEP 11: ''
+                                    ' Passo 3
                                     If (g = 0) Then
                                         If (MatrizInfoPayoff(e, Qjog - 1) = payoff(Qjog - 1)) Then
                                             c = c + 1
@@ -419,7 +419,7 @@ Public Class AddinModule
                                     End If
 
 
-                                    If (d = Qjog - 1) Then                  '' STEP 12: ''
+                                    If (d = Qjog - 1) Then
                                         'Checar alternativas repetidas qdo não for o ultimo payoff'
                                         If CType(PayoffSum(0), String) <> "" Then
 
@@ -467,7 +467,7 @@ Public Class AddinModule
                         '''' Auxiliar que serve para imprimir as linhas de equilibrio na planilha. O "IF" abaixo verifica '''
                         '''' se todas as estrategias puras são equilibrios de Nash, caso sejam elas são impressas'''
 
-                        If (d = 0) Then                                     '' STEP 13: ''
+                        If (d = 0) Then
                             For i = 0 To Qjog - 2
                                 If (payoff(i) <> perfiljog(i)) Then
                                     i = Qjog + 1

@@ -421,7 +421,7 @@ Public Class AddinModule
 
                                     If (d = Qjog - 1) Then
                                         'Checar alternativas repetidas qdo não for o ultimo payoff'
-                                        If CType(PayoffSum(0), String) <> "" Then
+                                        If PayoffSum(0) <> "" Then
 
                                             For i = 1 To Qjog - 1
                                                 If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) Then
@@ -512,13 +512,13 @@ Public Class AddinModule
                                         JogoEstrategico.Cells(5 + Rodada, Qjog * 2 + 3 + l + 1).Value = AchouAlternativa(l)
                                         JogoEstrategico.Cells(5 + Rodada, Qjog * 3 + 5 + l + 1).Value = PayoffColunaJogador(l)
                                     Next
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 7).Value = CType(payoffTotal / Qjog, Double)
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 9).Value = CType(Variancia ^ 0.5, Double)
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 7).Value = payoffTotal / Qjog
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 9).Value = Variancia ^ 0.5
                                     ' Dividing by Log(Qjog) scales the entropy to 0 to 1 for
                                     ' positive payoffs, with equal payoffs giving 1. For the
                                     ' example above, 0.5623 / 0.6931 ≈ 0.811.
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 10).Value = CType(-1 * Entropia / Log(Qjog), Double)
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 12).Value = CType(-1 * Entropia / Log(Qjog) + Variancia ^ 0.5, Double)
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 10).Value = -1 * Entropia / Log(Qjog)
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 12).Value = -1 * Entropia / Log(Qjog) + Variancia ^ 0.5
 
                                     ' These totals live for the whole procedure and += keeps
                                     ' adding to them, so each equilibrium must start from 0.
@@ -535,7 +535,7 @@ Public Class AddinModule
                         ' With no saved tie left, the list is cleared and perfiljog(m) moves
                         ' to the next alternative. Otherwise f - 1 makes the For repeat the
                         ' same alternative, so the next saved tie gets its own pass.
-                        If (CType(PayoffSum(h), String) = "") Then
+                        If (PayoffSum(h) = "") Then
                             UltimoPayoff = True
                             h = 0
                             For l = 0 To Qalt1

@@ -198,9 +198,9 @@ Public Class AddinModule
         Dim a, b, c, d, e, f, g, h, i, j, k, l, m, n, Qalt1, Qjog, BateJog, Rodada As Integer               ' a,b,c,d,e,f, variaveis auxiliares
         Dim Qalt As Long                                                                                    ' Qalt é o número de perfis de jogadas
         Dim Matriz(,), MatrizInfoPayoff(,), Cabecalho(), PayoffColunaJogador() As Object                   ' Matriz tem os pagamentos, MatrizInfoPayoff as estratégias e Cabeçalho os nomes dos jogadores
-        Dim perfiljog(), PayoffSumInv(), AchouAlternativa(), payoff() As Object                             ' perfiljog é o perfil de estratégias em teste
-        Dim PayoffSum() As String
-        Dim SomaPagamentos, payoffTotal, Variancia, Entropia As Double
+        Dim perfiljog(), PayoffsEmpatados(), AchouAlternativa(), MelhorAlternativa() As Object              ' perfiljog é o perfil de estratégias em teste
+        Dim AlternativasEmpatadas() As String
+        Dim SomaPagamentos, payoffTotal, SomaQuadrados, Entropia As Double
         Dim StartTime As Object
         Dim UltimoPayoff As Boolean
         Dim JogoEstrategico As Excel.Worksheet                                                              ' Define classe de planilha Jogo
@@ -275,22 +275,23 @@ Public Class AddinModule
 
             If k = 1 Then '''' If que roda uma única vez '''
 
-                ReDim payoff(Qjog)
+                ReDim MelhorAlternativa(Qjog)
                 ReDim perfiljog(Qjog)
                 ReDim AchouAlternativa(Qjog)
-                ReDim PayoffSumInv(Qalt1)
+                ReDim PayoffsEmpatados(Qalt1)
                 ' The last player ties on at most Qalt1 - 1 alternatives, so Qalt1 + 1 slots
                 ' always leave an empty one after the last tie.
                 ' A String element starts as Nothing, and VB's = treats Nothing as equal to
                 ' "", so an unset slot already counts as empty in the "" checks below.
-                ReDim PayoffSum(Qalt1)
+                ReDim AlternativasEmpatadas(Qalt1)
 
                 BateJog = 1
 
                 ' Achando Nash
                 n = 0
                 ' For each player d, PayoffColunaJogador(d) holds the best payoff found for
-                ' the current profile and payoff(d) the alternative that earns it.
+                ' the current profile and MelhorAlternativa(d) the alternative that earns
+                ' it.
                 ReDim PayoffColunaJogador(Qjog - 1)
                 j = 0
                 g = -1
@@ -321,10 +322,10 @@ Public Class AddinModule
                             d = Qjog - k
 
 
-                            'Passo 1 checando se o payoff Sum já está salvo pela AchaNash, caso esteja felicidades'
-                            If (d = Qjog - 1) And Not (PayoffSum(h) = "") Then
-                                PayoffColunaJogador(d) = PayoffSumInv(h)
-                                payoff(d) = PayoffSum(h)
+                            'Passo 1 checando se há AlternativasEmpatadas salvas, caso haja felicidades'
+                            If (d = Qjog - 1) And Not (AlternativasEmpatadas(h) = "") Then
+                                PayoffColunaJogador(d) = PayoffsEmpatados(h)
+                                MelhorAlternativa(d) = AlternativasEmpatadas(h)
                                 UltimoPayoff = False
                                 h = h + 1
                                 d = d - 1
@@ -340,13 +341,13 @@ Public Class AddinModule
 
 
                                         For i = 1 To Qjog - 1
-                                            If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) And (MatrizInfoPayoff(e, Qjog - 1) = payoff(Qjog - 1)) Then
+                                            If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) And (MatrizInfoPayoff(e, Qjog - 1) = MelhorAlternativa(Qjog - 1)) Then
                                                 j = j + 1
                                             End If
                                         Next
                                         If j = Qjog - 1 Then
                                             PayoffColunaJogador(d) = Matriz(e, d)
-                                            payoff(d) = MatrizInfoPayoff(e, d)
+                                            MelhorAlternativa(d) = MatrizInfoPayoff(e, d)
                                         End If
 
                                         j = 0
@@ -364,8 +365,8 @@ Public Class AddinModule
 
                                                     ' Stored as String so that "" can mark an empty
                                                     ' slot.
-                                                    PayoffSum(n) = CStr(MatrizInfoPayoff(e, Qjog - 1))
-                                                    PayoffSumInv(n) = Matriz(e, d)
+                                                    AlternativasEmpatadas(n) = CStr(MatrizInfoPayoff(e, Qjog - 1))
+                                                    PayoffsEmpatados(n) = Matriz(e, d)
 
                                                     n = n + 1
                                                 End If
@@ -405,7 +406,7 @@ Public Class AddinModule
 
                                     ' Passo 3
                                     If (g = 0) Then
-                                        If (MatrizInfoPayoff(e, Qjog - 1) = payoff(Qjog - 1)) Then
+                                        If (MatrizInfoPayoff(e, Qjog - 1) = MelhorAlternativa(Qjog - 1)) Then
                                             c = c + 1
                                         End If
                                     End If
@@ -415,13 +416,13 @@ Public Class AddinModule
                                     ' so among equal payoffs the first row found wins here.
                                     If (c = Qjog - 1) Then
                                         PayoffColunaJogador(d) = Matriz(e, d)
-                                        payoff(d) = MatrizInfoPayoff(e, Qjog - k)
+                                        MelhorAlternativa(d) = MatrizInfoPayoff(e, Qjog - k)
                                     End If
 
 
                                     If (d = Qjog - 1) Then
                                         'Checar alternativas repetidas qdo não for o ultimo payoff'
-                                        If PayoffSum(0) <> "" Then
+                                        If AlternativasEmpatadas(0) <> "" Then
 
                                             For i = 1 To Qjog - 1
                                                 If (MatrizInfoPayoff(e, Qjog - i - 1) = perfiljog(Qjog - i - 1)) And (Matriz(e, i) >= PayoffColunaJogador(i)) Then
@@ -436,8 +437,8 @@ Public Class AddinModule
                                                 h = 0
                                                 n = 0
                                                 For l = 0 To Qalt1
-                                                    PayoffSum(l) = ""
-                                                    PayoffSumInv(l) = ""
+                                                    AlternativasEmpatadas(l) = ""
+                                                    PayoffsEmpatados(l) = ""
                                                 Next
                                             End If
 
@@ -458,7 +459,7 @@ Public Class AddinModule
                             ' and k = Qjog ends the player loop early.
                             If (k > 1) Then
                                 If (d <> Qjog) Then
-                                    If (payoff(d) <> perfiljog(d)) Then
+                                    If (MelhorAlternativa(d) <> perfiljog(d)) Then
                                         k = Qjog
                                     End If
                                 End If
@@ -469,7 +470,7 @@ Public Class AddinModule
 
                         If (d = 0) Then
                             For i = 0 To Qjog - 2
-                                If (payoff(i) <> perfiljog(i)) Then
+                                If (MelhorAlternativa(i) <> perfiljog(i)) Then
                                     i = Qjog + 1
                                 End If
                                 ' i reaches Qjog - 2 here only if no mismatch came first,
@@ -491,13 +492,12 @@ Public Class AddinModule
                                     JogoEstrategico.Cells(4, Qjog * 4 + 10).Value = "Entropia"
                                     JogoEstrategico.Cells(4, Qjog * 4 + 12).Value = "Norma+Entropia"
 
-                                    ' Variancia gathers the sum of squares, so its square root
-                                    ' below is the Euclidean norm. Payoffs 3 and 1 give mean
-                                    ' 2, norm √10 ≈ 3.162, entropy ≈ 0.811 and Norma+Entropia
-                                    ' ≈ 3.973.
+                                    ' The square root of SomaQuadrados below is the Euclidean
+                                    ' norm. Payoffs 3 and 1 give mean 2, norm √10 ≈ 3.162,
+                                    ' entropy ≈ 0.811 and Norma+Entropia ≈ 3.973.
                                     For l = 0 To Qjog - 1
                                         SomaPagamentos += PayoffColunaJogador(l)
-                                        Variancia += PayoffColunaJogador(l) ^ 2
+                                        SomaQuadrados += PayoffColunaJogador(l) ^ 2
                                         payoffTotal += PayoffColunaJogador(l)
                                     Next
                                     For l = 0 To Qjog - 1
@@ -508,23 +508,23 @@ Public Class AddinModule
                                         Entropia += (PayoffColunaJogador(l) / SomaPagamentos) * Log(PayoffColunaJogador(l) / SomaPagamentos)
                                     Next
                                     For l = 0 To Qjog - 1
-                                        AchouAlternativa(l) = payoff(l)
+                                        AchouAlternativa(l) = MelhorAlternativa(l)
                                         JogoEstrategico.Cells(5 + Rodada, Qjog * 2 + 3 + l + 1).Value = AchouAlternativa(l)
                                         JogoEstrategico.Cells(5 + Rodada, Qjog * 3 + 5 + l + 1).Value = PayoffColunaJogador(l)
                                     Next
                                     JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 7).Value = payoffTotal / Qjog
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 9).Value = Variancia ^ 0.5
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 9).Value = SomaQuadrados ^ 0.5
                                     ' Dividing by Log(Qjog) scales the entropy to 0 to 1 for
                                     ' positive payoffs, with equal payoffs giving 1. For the
                                     ' example above, 0.5623 / 0.6931 ≈ 0.811.
                                     JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 10).Value = -1 * Entropia / Log(Qjog)
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 12).Value = -1 * Entropia / Log(Qjog) + Variancia ^ 0.5
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 12).Value = -1 * Entropia / Log(Qjog) + SomaQuadrados ^ 0.5
 
                                     ' These totals live for the whole procedure and += keeps
                                     ' adding to them, so each equilibrium must start from 0.
                                     SomaPagamentos = 0
                                     Entropia = 0
-                                    Variancia = 0
+                                    SomaQuadrados = 0
                                     payoffTotal = 0
                                     Rodada = Rodada + 1
                                     BateJog = BateJog + 1
@@ -535,12 +535,12 @@ Public Class AddinModule
                         ' With no saved tie left, the list is cleared and perfiljog(m) moves
                         ' to the next alternative. Otherwise f - 1 makes the For repeat the
                         ' same alternative, so the next saved tie gets its own pass.
-                        If (PayoffSum(h) = "") Then
+                        If (AlternativasEmpatadas(h) = "") Then
                             UltimoPayoff = True
                             h = 0
                             For l = 0 To Qalt1
-                                PayoffSum(l) = ""
-                                PayoffSumInv(l) = ""
+                                AlternativasEmpatadas(l) = ""
+                                PayoffsEmpatados(l) = ""
                             Next
                             If (1 + f <> Qalt1 + 1) Then
                                 perfiljog(m) = 1 + f

@@ -198,9 +198,9 @@ Public Class AddinModule
         Dim a, b, c, d, e, f, g, h, i, j, k, l, m, n, Qalt1, Qjog, BateJog, Rodada As Integer               ' a,b,c,d,e,f, variaveis auxiliares
         Dim Qalt As Long                                                                                    ' Qalt é o número de perfis de jogadas
         Dim Matriz(,), MatrizInfoPayoff(,), Cabecalho(), PayoffColunaJogador() As Object                   ' Matriz tem os pagamentos, MatrizInfoPayoff as estratégias e Cabeçalho os nomes dos jogadores
-        Dim perfiljog(), PayoffsEmpatados(), AchouAlternativa(), MelhorAlternativa() As Object              ' perfiljog é o perfil de estratégias em teste
+        Dim perfiljog(), PayoffsEmpatados(), MelhorAlternativa() As Object                                  ' perfiljog é o perfil de estratégias em teste
         Dim AlternativasEmpatadas() As String
-        Dim SomaPagamentos, payoffTotal, SomaQuadrados, Entropia As Double
+        Dim SomaPagamentos, SomaQuadrados, Entropia As Double
         Dim StartTime As Object
         Dim UltimoPayoff As Boolean
         Dim JogoEstrategico As Excel.Worksheet                                                              ' Define classe de planilha Jogo
@@ -277,7 +277,6 @@ Public Class AddinModule
 
                 ReDim MelhorAlternativa(Qjog)
                 ReDim perfiljog(Qjog)
-                ReDim AchouAlternativa(Qjog)
                 ReDim PayoffsEmpatados(Qalt1)
                 ' The last player ties on at most Qalt1 - 1 alternatives, so Qalt1 + 1 slots
                 ' always leave an empty one after the last tie.
@@ -498,7 +497,6 @@ Public Class AddinModule
                                     For l = 0 To Qjog - 1
                                         SomaPagamentos += PayoffColunaJogador(l)
                                         SomaQuadrados += PayoffColunaJogador(l) ^ 2
-                                        payoffTotal += PayoffColunaJogador(l)
                                     Next
                                     For l = 0 To Qjog - 1
                                         ' Shannon entropy of the payoff shares. A zero payoff
@@ -508,11 +506,10 @@ Public Class AddinModule
                                         Entropia += (PayoffColunaJogador(l) / SomaPagamentos) * Log(PayoffColunaJogador(l) / SomaPagamentos)
                                     Next
                                     For l = 0 To Qjog - 1
-                                        AchouAlternativa(l) = MelhorAlternativa(l)
-                                        JogoEstrategico.Cells(5 + Rodada, Qjog * 2 + 3 + l + 1).Value = AchouAlternativa(l)
+                                        JogoEstrategico.Cells(5 + Rodada, Qjog * 2 + 3 + l + 1).Value = MelhorAlternativa(l)
                                         JogoEstrategico.Cells(5 + Rodada, Qjog * 3 + 5 + l + 1).Value = PayoffColunaJogador(l)
                                     Next
-                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 7).Value = payoffTotal / Qjog
+                                    JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 7).Value = SomaPagamentos / Qjog
                                     JogoEstrategico.Cells(5 + Rodada, Qjog * 4 + 9).Value = SomaQuadrados ^ 0.5
                                     ' Dividing by Log(Qjog) scales the entropy to 0 to 1 for
                                     ' positive payoffs, with equal payoffs giving 1. For the
@@ -525,7 +522,6 @@ Public Class AddinModule
                                     SomaPagamentos = 0
                                     Entropia = 0
                                     SomaQuadrados = 0
-                                    payoffTotal = 0
                                     Rodada = Rodada + 1
                                     BateJog = BateJog + 1
                                 End If

@@ -201,7 +201,7 @@ Public Class AddinModule
         Dim perfiljog(), PayoffsEmpatados(), MelhorAlternativa() As Object                                  ' perfiljog é o perfil de estratégias em teste
         Dim AlternativasEmpatadas() As String
         Dim SomaPagamentos, SomaQuadrados, Entropia As Double
-        Dim StartTime As Object
+        Dim startTime As Object
         Dim UltimoPayoff As Boolean
         Dim JogoEstrategico As Excel.Worksheet                                                              ' Define classe de planilha Jogo
 
@@ -538,7 +538,7 @@ Public Class AddinModule
                                 AlternativasEmpatadas(l) = ""
                                 PayoffsEmpatados(l) = ""
                             Next
-                            If (1 + f <> Qalt1 + 1) Then
+                            If (f <> Qalt1) Then
                                 perfiljog(m) = 1 + f
                             End If
                         Else
